@@ -1,0 +1,80 @@
+Imports FTLibrary
+
+''' <summary>
+''' One timeline row for a player's rotation in the third quarter. Each column is turned into text
+''' once when the row is built, and the fields are read-only after that.
+''' </summary>
+Public Class PlayerQ3Rotation
+    Private ReadOnly _timeOfDay As String
+    Private ReadOnly _time As String
+    Private ReadOnly _type As String
+    Private ReadOnly _length As String
+    Private ReadOnly _fieldTime As String
+    Private ReadOnly _benchTime As String
+    Private ReadOnly _matchFieldTime As String
+    Private ReadOnly _matchBenchTime As String
+
+    Public Sub New(ByVal rotation As MatchPlayerTimeline)
+
+        _timeOfDay = rotation.TimeOfDay
+        _time = CalcMinutes(rotation.QuarterTime, False)
+        _type = rotation.ToString
+        _length = CalcMinutes(rotation.Length, False)
+        ' The field and bench columns are the running totals at this rotation. The match columns
+        ' carry the totals across the whole match. Each is formatted with "{0}", which leaves the
+        ' CalcMinutes text unchanged.
+        _fieldTime = String.Format("{0}", CalcMinutes(rotation.FieldTime, False))
+        _benchTime = String.Format("{0}", CalcMinutes(rotation.BenchTime, False))
+        _matchFieldTime = String.Format("{0}", CalcMinutes(rotation.MatchFieldTime, False))
+        _matchBenchTime = String.Format("{0}", CalcMinutes(rotation.MatchBenchTime, False))
+
+    End Sub
+
+    Public ReadOnly Property TimeOfDay() As String
+        Get
+            Return _timeOfDay
+        End Get
+    End Property
+
+    Public ReadOnly Property Time() As String
+        Get
+            Return _time
+        End Get
+    End Property
+
+    Public ReadOnly Property Type() As String
+        Get
+            Return _type
+        End Get
+    End Property
+
+    Public ReadOnly Property Length() As String
+        Get
+            Return _length
+        End Get
+    End Property
+
+    Public ReadOnly Property FieldTime() As String
+        Get
+            Return _fieldTime
+        End Get
+    End Property
+
+    Public ReadOnly Property BenchTime() As String
+        Get
+            Return _benchTime
+        End Get
+    End Property
+
+    Public ReadOnly Property MatchFieldTime() As String
+        Get
+            Return _matchFieldTime
+        End Get
+    End Property
+
+    Public ReadOnly Property MatchBenchTime() As String
+        Get
+            Return _matchBenchTime
+        End Get
+    End Property
+End Class

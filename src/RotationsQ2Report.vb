@@ -1,0 +1,135 @@
+Imports FTLibrary
+
+''' <summary>
+''' Pairs an off and an on timeline entry in one row. A side left as Nothing keeps its fields as
+''' Nothing.
+''' </summary>
+Public Class RotationsQ2Report
+
+    'CLASS CONSTRUCTOR
+    Public Sub New(ByVal offTimeline As MatchTeamTimeline, ByVal onTimeline As MatchTeamTimeline, ByVal match As Match, ByVal teamType As String)
+
+        If Not offTimeline Is Nothing Then
+            _offTime = CalcMinutes(offTimeline.QuarterTime, True)
+            ' The display name is found by looking up the timeline player's MatchID in the team's
+            ' player list and casting to Player.
+            _offName = DirectCast(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(2, True)
+            ' No "[SUB] " prefix is added here, so substitution entries read the same as ordinary
+            ' rotations.
+            _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
+            ' Each percent is the player's accumulated time divided by the elapsed time at this
+            ' entry, for the quarter and for the match.
+            _offMatchPercent = CalcPercent(offTimeline.Player.MatchTime, offTimeline.MatchTime, True)
+            _offBackColour = offTimeline.Player.RotationColour.Name
+        End If
+
+        If Not onTimeline Is Nothing Then
+            _onTime = CalcMinutes(onTimeline.QuarterTime, True)
+            _onName = DirectCast(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(2, True)
+            _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
+            _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)
+            _onBackColour = onTimeline.Player.RotationColour.Name
+        End If
+
+    End Sub
+
+    'OFF VARIABLES
+    Private _offTime As String
+    Private _offName As String
+    Private _offQuarterPercent As String
+    Private _offMatchPercent As String
+    Private _offBackColour As String
+
+    'OFF PROPERTIES
+    Public ReadOnly Property OffTime() As String
+        Get
+            Return _offTime
+        End Get
+    End Property
+
+    Public ReadOnly Property OffName() As String
+        Get
+            Return _offName
+        End Get
+    End Property
+
+    Public ReadOnly Property OffQuarterPercent() As String
+        Get
+            Return _offQuarterPercent
+        End Get
+    End Property
+
+    Public ReadOnly Property OffMatchPercent() As String
+        Get
+            Return _offMatchPercent
+        End Get
+    End Property
+
+    Public ReadOnly Property OffBackColour() As String
+        Get
+            Return _offBackColour
+        End Get
+    End Property
+
+    Public ReadOnly Property OffForeColour() As String
+        Get
+            ' White text is used only for the four dark colour names. Any other name, or Nothing
+            ' when no off entry exists, gives black.
+            If _offBackColour = "Blue" Or _offBackColour = "Green" Or _offBackColour = "Purple" Or _offBackColour = "Red" Then
+                Return "White"
+            Else
+                Return "Black"
+            End If
+        End Get
+    End Property
+
+    'ON VARIABLES
+    Private _onTime As String
+    Private _onName As String
+    Private _onQuarterPercent As String
+    Private _onMatchPercent As String
+    Private _onBackColour As String
+
+    'ON PROPERTIES
+    Public ReadOnly Property OnTime() As String
+        Get
+            Return _onTime
+        End Get
+    End Property
+
+    Public ReadOnly Property OnName() As String
+        Get
+            Return _onName
+        End Get
+    End Property
+
+    Public ReadOnly Property OnQuarterPercent() As String
+        Get
+            Return _onQuarterPercent
+        End Get
+    End Property
+
+    Public ReadOnly Property OnMatchPercent() As String
+        Get
+            Return _onMatchPercent
+        End Get
+    End Property
+
+    Public ReadOnly Property OnBackColour() As String
+        Get
+            Return _onBackColour
+        End Get
+    End Property
+
+    Public ReadOnly Property OnForeColour() As String
+        Get
+            ' Same colour rule as the off side, so both halves of a row contrast the same way.
+            If _onBackColour = "Blue" Or _onBackColour = "Green" Or _onBackColour = "Purple" Or _onBackColour = "Red" Then
+                Return "White"
+            Else
+                Return "Black"
+            End If
+        End Get
+    End Property
+
+End Class
