@@ -1,3 +1,4 @@
+Namespace Global.FTLibrary
 Public Module CalculationsModule
 
 #Region "Public Functions"
@@ -114,3 +115,4 @@ Public Module CalculationsModule
 #End Region
 
 End Module
+End Namespace

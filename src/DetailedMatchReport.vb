@@ -54,14 +54,14 @@ Public Class DetailedMatchReport
         _foreColour = "Black"
         ' A status not listed here leaves the back colour Nothing, with black text.
         Select Case player.InjuryStatus
-            Case InjuryStatus.Well
+            Case InjuryStatus.No
                 _backColour = "AliceBlue"
-            Case InjuryStatus.Niggling
+            Case InjuryStatus.Temporary
                 _backColour = "Yellow"
-            Case InjuryStatus.Injured
+            Case InjuryStatus.Permanent
                 _backColour = "#d21e1e"
                 _foreColour = "White"
-            Case InjuryStatus.Sick
+            Case InjuryStatus.Retired
                 _backColour = "MidnightBlue"
                 _foreColour = "White"
         End Select
@@ -88,11 +88,12 @@ Public Class DetailedMatchReport
             For i As Integer = 0 To player.Quarter(q).Timeline.Count - 1
                 Dim fieldLength, benchLength As Integer
                 Select Case player.Quarter(q).Timeline(i).Type
-                    ' A field run starts at Start or EndHalf and keeps adding lengths while the
-                    ' next event is Start, EndHalf or a swap. For example, Start 300, SwapOnField
-                    ' 120, then SubOff gives one field stint of CalcMinutes(420), and the bench
-                    ' run begins at SubOff.
-                    Case TimelineType.Start, TimelineType.EndHalf
+                    ' A field run starts at a Midfield or Attack segment and keeps adding lengths
+                    ' while the next segment is Midfield or Attack too. For example,
+                    ' StartedOnMidfield 300, SubstitutedBackToAttack 120, then
+                    ' SubstitutedBackToBench gives one field stint of CalcMinutes(420), and the
+                    ' bench run begins at SubstitutedBackToBench.
+                    Case PlayerTimelineType.StartedOnMidfield, PlayerTimelineType.StartedOnAttack, PlayerTimelineType.SubstitutedBackToMidfield, PlayerTimelineType.SubstitutedBackToAttack
                         fieldLength = player.Quarter(q).Timeline(i).Length
                         Do
                             i += 1
@@ -109,7 +110,7 @@ Public Class DetailedMatchReport
                                 Exit Do
                             End If
                             Select Case player.Quarter(q).Timeline(i).Type
-                                Case TimelineType.Start, TimelineType.EndHalf, TimelineType.SwapOnField, TimelineType.SwapOnSub
+                                Case PlayerTimelineType.StartedOnMidfield, PlayerTimelineType.StartedOnAttack, PlayerTimelineType.SubstitutedBackToMidfield, PlayerTimelineType.SubstitutedBackToAttack
                                     fieldLength += player.Quarter(q).Timeline(i).Length
                                 Case Else
                                     If _playerFieldLength(q - 1) <> "" Then
@@ -123,10 +124,10 @@ Public Class DetailedMatchReport
                                     Exit Do
                             End Select
                         Loop
-                    ' A bench run starts at SubOn, SubOff, EndQuarter or StartHalf and, like the
-                    ' field run, absorbs swaps. It closes on any event outside that list, such as
-                    ' Start or EndHalf.
-                    Case TimelineType.SubOn, TimelineType.SubOff, TimelineType.EndQuarter, TimelineType.StartHalf
+                    ' A bench run starts at a Bench segment and, like the field run, absorbs the
+                    ' Bench segments that follow. It closes on any segment outside that list, such
+                    ' as a Midfield or Attack one.
+                    Case PlayerTimelineType.StartedOnBench, PlayerTimelineType.SubstitutedBackToBench
                         benchLength = player.Quarter(q).Timeline(i).Length
                         Do
                             i += 1
@@ -140,7 +141,7 @@ Public Class DetailedMatchReport
                                 Exit Do
                             End If
                             Select Case player.Quarter(q).Timeline(i).Type
-                                Case TimelineType.SubOn, TimelineType.SubOff, TimelineType.EndQuarter, TimelineType.StartHalf, TimelineType.SwapOnField, TimelineType.SwapOnSub
+                                Case PlayerTimelineType.StartedOnBench, PlayerTimelineType.SubstitutedBackToBench
                                     benchLength += player.Quarter(q).Timeline(i).Length
                                 Case Else
                                     If _playerBenchLength(q - 1) <> "" Then

@@ -43,14 +43,14 @@ Public Class MatchReport
         ' A status outside these four cases leaves BackColour as Nothing, while ForeColour stays
         ' Black.
         Select Case player.InjuryStatus
-            Case FTLibrary.Player.InjuryStatusType.Ok
+            Case FTLibrary.Enums.InjuryStatus.No
                 _backColour = "AliceBlue"
-            Case FTLibrary.Player.InjuryStatusType.Minor
+            Case FTLibrary.Enums.InjuryStatus.Temporary
                 _backColour = "Yellow"
-            Case FTLibrary.Player.InjuryStatusType.Injured
+            Case FTLibrary.Enums.InjuryStatus.Permanent
                 _backColour = "#d21e1e"
                 _foreColour = "White"
-            Case FTLibrary.Player.InjuryStatusType.Serious
+            Case FTLibrary.Enums.InjuryStatus.Retired
                 _backColour = "MidnightBlue"
                 _foreColour = "White"
         End Select

@@ -39,14 +39,14 @@ Public Class PositionForwardReport
         ' Statuses not listed here leave the back colour as Nothing and the fore colour Black. The
         ' two dark backgrounds switch the text to white.
         Select Case player.InjuryStatus
-            Case InjuryStatuses.Injured
+            Case InjuryStatus.No
                 _backColour = "AliceBlue"
-            Case InjuryStatuses.Probable
+            Case InjuryStatus.Temporary
                 _backColour = "Yellow"
-            Case InjuryStatuses.Unlikely
+            Case InjuryStatus.Permanent
                 _backColour = "#d21e1e"
                 _foreColour = "White"
-            Case InjuryStatuses.Eliminated
+            Case InjuryStatus.Retired
                 _backColour = "MidnightBlue"
                 _foreColour = "White"
         End Select
