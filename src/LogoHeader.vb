@@ -18,7 +18,7 @@ Public Class LogoHeader
     ''' </summary>
     Public ReadOnly Property LogoPath As String
         Get
-            Return "file://" & Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel\Logos\" & Me._teamName & ".jpeg")
+            Return "file://" & Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg")
         End Get
     End Property
 #End Region
@@ -28,13 +28,13 @@ Public Class LogoHeader
     ''' exists yet, so a file already there is never overwritten.
     ''' </summary>
     Private Sub SaveLogo()
-        If Not Directory.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel\Logos")) Then
-            Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel\Logos"))
+        If Not Directory.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos")) Then
+            Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos"))
         End If
 
-        If Not File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel\Logos\" & Me._teamName & ".jpeg")) Then
+        If Not File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg")) Then
             Dim img As Image = My.Resources.LanmeRelHeader
-            img.Save(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel\Logos\" & Me._teamName & ".jpeg"))
+            img.Save(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg"))
         End If
     End Sub
 End Class
