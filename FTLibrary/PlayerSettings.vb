@@ -1,6 +1,6 @@
 ''' <summary>
-''' A player's alert limits: minutes on the field that raise an alert or a warning, and a share of
-''' the time played that raises an alert. A limit is reached when the value is at or above it; a
+''' A player's alert limits: minutes on the field, and a share of the time played, that raise an
+''' alert or a warning. A limit is reached when the value is at or above it; a
 ''' limit of 0 is not set and never reached.
 ''' </summary>
 Public Class PlayerAlertSettings
@@ -9,6 +9,7 @@ Public Class PlayerAlertSettings
     Public Property MinutesAlert As Integer
     Public Property MinutesWarning As Integer
     Public Property PercentAlert As Integer
+    Public Property PercentWarning As Integer
 #End Region
 
 #Region "Public Functions"
@@ -23,6 +24,10 @@ Public Class PlayerAlertSettings
 
     Public Function IsPercentAlert(ByVal percent As Integer) As Boolean
         Return IsReached(percent, PercentAlert)
+    End Function
+
+    Public Function IsPercentWarning(ByVal percent As Integer) As Boolean
+        Return IsReached(percent, PercentWarning)
     End Function
 
 #End Region

@@ -181,7 +181,7 @@ Public Class DetailedMatchReport
             ' Without alerts the cell is AntiqueWhite.
             If player.Settings.Quarter(q).IsPercentAlert(CalcPercent(player.Quarter(q).Time, match.Quarter(q).Time, False)) And showAlerts Then
                 _playerPercentBackColour(q - 1) = "Red"
-            ElseIf player.Settings.Quarter(q).IsPercentAlert(CalcPercent(player.Quarter(q).Time, match.Quarter(q).Time, False)) And showAlerts Then
+            ElseIf player.Settings.Quarter(q).IsPercentWarning(CalcPercent(player.Quarter(q).Time, match.Quarter(q).Time, False)) And showAlerts Then
                 _playerPercentBackColour(q - 1) = "Yellow"
             Else
                 _playerPercentBackColour(q - 1) = "AntiqueWhite"
@@ -200,7 +200,7 @@ Public Class DetailedMatchReport
         ' Without alerts the match percent cell is LemonChiffon.
         If player.Settings.IsPercentAlert(CalcPercent(player.MatchTime, match.MatchTime, False)) And showAlerts Then
             _matchPlayerPercentBackColour = "Red"
-        ElseIf player.Settings.IsPercentAlert(CalcPercent(player.MatchTime, match.MatchTime, False)) And showAlerts Then
+        ElseIf player.Settings.IsPercentWarning(CalcPercent(player.MatchTime, match.MatchTime, False)) And showAlerts Then
             _matchPlayerPercentBackColour = "Yellow"
         Else
             _matchPlayerPercentBackColour = "LemonChiffon"

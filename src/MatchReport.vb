@@ -83,7 +83,7 @@ Public Class MatchReport
             ' number. CInt rounds halves to even, for example 62.5 becomes 62.
             If player.Settings.Quarter(i).IsPercentAlert(CInt(CalcPercent(player.Quarter(i).Time, match.Quarter(i).Time, False))) And showAlerts Then
                 _playerPercentBackColour(i - 1) = "Red"
-            ElseIf player.Settings.Quarter(i).IsPercentAlert(CInt(CalcPercent(player.Quarter(i).Time, match.Quarter(i).Time, False))) And showAlerts Then
+            ElseIf player.Settings.Quarter(i).IsPercentWarning(CInt(CalcPercent(player.Quarter(i).Time, match.Quarter(i).Time, False))) And showAlerts Then
                 _playerPercentBackColour(i - 1) = "Yellow"
             Else
                 _playerPercentBackColour(i - 1) = "AntiqueWhite"
@@ -111,7 +111,7 @@ Public Class MatchReport
         End If
         If player.Settings.IsPercentAlert(CInt(CalcPercent(player.MatchTime, match.MatchTime, False))) And showAlerts Then
             _matchPlayerPercentBackColour = "Red"
-        ElseIf player.Settings.IsPercentAlert(CInt(CalcPercent(player.MatchTime, match.MatchTime, False))) And showAlerts Then
+        ElseIf player.Settings.IsPercentWarning(CInt(CalcPercent(player.MatchTime, match.MatchTime, False))) And showAlerts Then
             _matchPlayerPercentBackColour = "Yellow"
         Else
             _matchPlayerPercentBackColour = "LemonChiffon"

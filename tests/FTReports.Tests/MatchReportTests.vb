@@ -207,6 +207,8 @@ Public Class MatchReportTests
         player.Settings.Quarter(2).MinutesWarning = 10
         player.Settings.Quarter(3).MinutesAlert = 11
         player.Settings.Quarter(3).PercentAlert = 100
+        player.Settings.Quarter(3).PercentWarning = 90
+        player.Settings.Quarter(4).PercentWarning = 100
         player.Settings.MinutesAlert = 40
         player.Settings.PercentAlert = 90
 
@@ -216,8 +218,14 @@ Public Class MatchReportTests
             Assert.Equal("Transparent", row.Q3PlayerFieldBackColour)
             Assert.Equal("AntiqueWhite", row.Q2PlayerPercentBackColour)
             Assert.Equal("Red", row.Q3PlayerPercentBackColour)
+            Assert.Equal("Yellow", row.Q4PlayerPercentBackColour)
             Assert.Equal("Red", row.MatchPlayerFieldBackColour)
             Assert.Equal("Red", row.MatchPlayerPercentBackColour)
+        Next
+        player.Settings.PercentAlert = 0
+        player.Settings.PercentWarning = 90
+        For Each row As Object In {New MatchReport(match, player, "Home", False, True), New DetailedMatchReport(match, player, "Home", False, True)}
+            Assert.Equal("Yellow", row.MatchPlayerPercentBackColour)
         Next
         For Each row As Object In {New MatchReport(match, player, "Home", False, False), New DetailedMatchReport(match, player, "Home", False, False)}
             Assert.Equal("Transparent", row.Q1PlayerFieldBackColour)
