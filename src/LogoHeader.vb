@@ -8,6 +8,7 @@ Public Class LogoHeader
 
 #Region "Constructors"
     Public Sub New(teamName As String)
+        _teamName = teamName
         SaveLogo()
     End Sub
 #End Region

@@ -37,7 +37,7 @@ Public Class HeaderAndSeasonTests
         Dim dataHome As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", folder)
         Try
-            Dim logo As String = Path.Combine(folder, "LanmeRel", "Logos", "LanmeRel.jpeg")
+            Dim logo As String = Path.Combine(folder, "LanmeRel", "Logos", "Lions.jpeg")
 
             Dim header As New LogoHeader("Lions")
 
