@@ -58,9 +58,9 @@ Public Class ProjectionsReport
                 secondsLeftTotal = (quarterLength * 60) + match.Quarter(1).Time + match.Quarter(2).Time + match.Quarter(3).Time
         End Select
         ' Subtracts the time the player has already missed and the extra minutes off. Example:
-        ' 2400 - (1500 - 900) - 300 = 1500, which is 62.5%. Large inputs can make the result
-        ' negative.
-        secondsLeft = secondsLeftTotal - (match.MatchTime - player.MatchTime) - (minutes * 60)
+        ' 2400 - (1500 - 900) - 300 = 1500, which is 62.5%. Extra minutes beyond the time left
+        ' leave the player with the time already played.
+        secondsLeft = Math.Max(secondsLeftTotal - (match.MatchTime - player.MatchTime) - (minutes * 60), player.MatchTime)
 
         Return String.Format("{0} [{1}]", CalcMinutes(secondsLeft, False), CalcPercent(secondsLeft, secondsLeftTotal, True))
     End Function

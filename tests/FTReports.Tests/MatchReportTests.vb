@@ -139,7 +139,7 @@ Public Class MatchReportTests
         Assert.Equal(2, row.Rotations)
         Assert.Equal("30:00 [75%]", row.Projected0)
         Assert.Equal("25:00 [62%]", row.Projected5)
-        Assert.Equal("00:00 [0%]", row.Projected30)
+        Assert.Equal("15:00 [38%]", row.Projected30)
     End Sub
 
     <Fact>
