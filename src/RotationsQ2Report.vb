@@ -14,8 +14,9 @@ Public Class RotationsQ2Report
             ' The display name is found by looking up the timeline player's MatchID in the team's
             ' player list and casting to Player.
             _offName = DirectCast(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(2, True)
-            ' No "[SUB] " prefix is added here, so substitution entries read the same as ordinary
-            ' rotations.
+            ' Type 3 marks a substitution on the off side. The on side uses type 4 for the same
+            ' marker.
+            If offTimeline.Type = 3 Then _offName = _offName.Insert(0, "[SUB] ")
             _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
             ' Each percent is the player's accumulated time divided by the elapsed time at this
             ' entry, for the quarter and for the match.
@@ -26,6 +27,7 @@ Public Class RotationsQ2Report
         If Not onTimeline Is Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
             _onName = DirectCast(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(2, True)
+            If onTimeline.Type = 4 Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)
             _onBackColour = onTimeline.Player.RotationColour.Name

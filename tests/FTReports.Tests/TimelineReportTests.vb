@@ -101,13 +101,9 @@ Public Class TimelineReportTests
 
         Dim rows() As Object = RotationRows(offEntry, onEntry, match)
 
-        Assert.Equal("[SUB] 7 Smith, Ann", rows(0).OffName)
-        Assert.Equal("[SUB] 12 Brown, Bea", rows(0).OnName)
-        For Each row As Object In rows.Skip(1)
-            Assert.Equal("7 Smith, Ann", row.OffName)
-            Assert.Equal("12 Brown, Bea", row.OnName)
-        Next
         For Each row As Object In rows
+            Assert.Equal("[SUB] 7 Smith, Ann", row.OffName)
+            Assert.Equal("[SUB] 12 Brown, Bea", row.OnName)
             Assert.Equal("06:40", row.OffTime)
             Assert.Equal("75%", row.OffQuarterPercent)
             Assert.Equal("60%", row.OffMatchPercent)
