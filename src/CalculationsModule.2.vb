@@ -20,9 +20,10 @@ Public Module CalculationsModule
 
     Public Function PageFooterFormat(ByVal reportDate As String) As String
         Dim footerDate As String
-        ' A 19-character value keeps its first 9 characters and any other value keeps its first
-        ' 10. A value shorter than 10 characters makes Substring throw.
-        If reportDate.Length = 19 Then
+        ' An 18-character value keeps its first 9 characters, the date of "1/08/2026 14:05:00",
+        ' and any other value keeps its first 10. A value shorter than 10 characters makes
+        ' Substring throw.
+        If reportDate.Length = 18 Then
             footerDate = reportDate.Substring(0, 9)
         Else
             footerDate = reportDate.Substring(0, 10)

@@ -26,8 +26,8 @@ Public Class CalculationsTests
         Assert.Equal("Minutes - Alert does not exist.", FTLibrary.CalculationsModule.AlertDoesNotExistErrorMessage("Minutes"))
         Assert.Equal("Yes", FTLibrary.CalculationsModule.BoolToYesNo(True))
         Assert.Equal("No", FTLibrary.CalculationsModule.BoolToYesNo(False))
-        Assert.Equal("2026-08-0     Page ", FTLibrary.CalculationsModule.PageFooterFormat("2026-08-01 14:05:00"))
-        Assert.Equal("2026-08-01     Page ", FTLibrary.CalculationsModule.PageFooterFormat("2026-08-01"))
+        Assert.Equal("2026-08-01     Page ", FTLibrary.CalculationsModule.PageFooterFormat("2026-08-01 14:05:00"))
+        Assert.Equal("1/08/2026     Page ", FTLibrary.CalculationsModule.PageFooterFormat("1/08/2026 14:05:00"))
         Assert.Equal("05", FTLibrary.CalculationsModule.WithLeadingZero("5"))
         Assert.Equal("12", FTLibrary.CalculationsModule.WithLeadingZero("12"))
     End Sub
