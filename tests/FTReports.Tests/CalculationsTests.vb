@@ -2,7 +2,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The formatting calls: src/CalculationsModule.vb, which the reports use, and
-''' FTLibrary.CalculationsModule from src/CalculationsModule.2.vb.
+''' FTLibrary.CalculationsModule from src/FTLibrary/CalculationsModule.vb.
 ''' </summary>
 Public Class CalculationsTests
 
