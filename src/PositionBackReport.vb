@@ -16,17 +16,17 @@ Public Class PositionBackReport
     ' Shown as "LastName, FirstName".
     _name = String.Format("{0}, {1}", player.LastName, player.FirstName)
     _foreColour = "Black"
-    ' Only statuses 0 to 3 are mapped. Any other value leaves BackColour as Nothing and
+    ' Only the four statuses are mapped. Any other value leaves BackColour as Nothing and
     ' ForeColour as Black.
     Select Case player.InjuryStatus
-      Case 0
+      Case FTLibrary.Enums.InjuryStatus.No
         _backColour = "AliceBlue"
-      Case 1
+      Case FTLibrary.Enums.InjuryStatus.Temporary
         _backColour = "Yellow"
-      Case 2
+      Case FTLibrary.Enums.InjuryStatus.Permanent
         _backColour = "#d21e1e"
         _foreColour = "White"
-      Case 3
+      Case FTLibrary.Enums.InjuryStatus.Retired
         _backColour = "MidnightBlue"
         _foreColour = "White"
     End Select

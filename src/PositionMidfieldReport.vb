@@ -46,16 +46,17 @@ Public Class PositionMidfieldReport
         _name = String.Format("{0}, {1}", player.LastName, player.FirstName)
 
         _foreColour = "Black"
-        ' An InjuryStatus outside 0 to 3 leaves _backColour as Nothing, with a Black fore colour.
+        ' An InjuryStatus outside these four leaves _backColour as Nothing, with a Black fore
+        ' colour.
         Select Case player.InjuryStatus
-            Case 0
+            Case InjuryStatus.No
                 _backColour = "AliceBlue"
-            Case 1
+            Case InjuryStatus.Temporary
                 _backColour = "Yellow"
-            Case 2
+            Case InjuryStatus.Permanent
                 _backColour = "#d21e1e"
                 _foreColour = "White"
-            Case 3
+            Case InjuryStatus.Retired
                 _backColour = "MidnightBlue"
                 _foreColour = "White"
         End Select

@@ -13,10 +13,10 @@ Public Class RotationsQ1Report
             _offTime = CalcMinutes(offTimeline.QuarterTime, True)
             ' The display name comes from the team's player list, looked up by the timeline
             ' player's MatchID and cast to Player.
-            _offName = DirectCast(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(2, True)
-            ' Type 3 marks a substitution on the off side. The on side uses type 4 for the same
-            ' marker.
-            If offTimeline.Type = 3 Then _offName = _offName.Insert(0, "[SUB] ")
+            _offName = DirectCast(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            ' A substitution back to the bench marks the off side. The on side is marked when it is
+            ' substituted back to midfield.
+            If offTimeline.Type = PlayerTimelineType.SubstitutedBackToBench Then _offName = _offName.Insert(0, "[SUB] ")
             ' Percents are the player's time as a share of the elapsed quarter and match time at
             ' this timeline point.
             _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
@@ -26,8 +26,8 @@ Public Class RotationsQ1Report
 
         If Not onTimeline Is Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
-            _onName = DirectCast(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(2, True)
-            If onTimeline.Type = 4 Then _onName = _onName.Insert(0, "[SUB] ")
+            _onName = DirectCast(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            If onTimeline.Type = PlayerTimelineType.SubstitutedBackToMidfield Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)
             _onBackColour = onTimeline.Player.RotationColour.Name

@@ -32,7 +32,7 @@ Public Class RotationsQ3Report
             ' MatchID. teamType must therefore pick the team that holds this player, and the entry
             ' found must be a Player or CType throws.
             _offName = CType(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
-            If offTimeline.Type = 3 Then _offName = _offName.Insert(0, "[SUB] ")
+            If offTimeline.Type = PlayerTimelineType.SubstitutedBackToBench Then _offName = _offName.Insert(0, "[SUB] ")
             ' This is the player's quarter time as a share of the timeline's quarter time.
             _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
             ' This is the same share, taken over the whole match instead of the quarter.
@@ -44,7 +44,7 @@ Public Class RotationsQ3Report
         If onTimeline IsNot Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
             _onName = CType(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
-            If onTimeline.Type = 4 Then _onName = _onName.Insert(0, "[SUB] ")
+            If onTimeline.Type = PlayerTimelineType.SubstitutedBackToMidfield Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)
             _onBackColour = onTimeline.Player.RotationColour.Name

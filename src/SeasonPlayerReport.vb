@@ -42,16 +42,16 @@ Public Class SeasonPlayerReport
         ' This is the player's match time as a share of the match's total time.
         _percentage = CalcPercent(player.MatchTime(), match.MatchTime(), False)
         _foreColour = "Black"
-        ' Only statuses 1 to 3 set a background. Any other value, including 0, leaves BackColour
-        ' as Nothing, unlike the round-only constructor, which sets White.
+        ' Only Temporary, Permanent and Retired set a background. Any other value, including No,
+        ' leaves BackColour as Nothing, unlike the round-only constructor, which sets White.
         Select Case player.InjuryStatus
-            Case 1  ' Minor
+            Case InjuryStatus.Temporary
                 _backColour = "Yellow"
-            Case 2  ' Moderate
+            Case InjuryStatus.Permanent
                 _backColour = "#d21e1e"
-                ' White text goes with the two darker backgrounds, for statuses 2 and 3.
+                ' White text goes with the two darker backgrounds, Permanent and Retired.
                 _foreColour = "White"
-            Case 3  ' Major
+            Case InjuryStatus.Retired
                 _backColour = "MidnightBlue"
                 _foreColour = "White"
         End Select
