@@ -11,12 +11,12 @@ Public Class BenchFooter
             ' Starting times come from the first timeline entry of each player's quarter, so every
             ' starting-bench player needs at least one entry.
             For Each P As FTLibrary.MatchPlayerExtended In match.Team(teamType).Quarter(i).StartingBench
-                _starting(i - 1) &= String.Format("{0}, {1} [{2}]    ", DirectCast(match.Team(teamType).Players(P.MatchID), FTLibrary.Player).LastName, DirectCast(match.Team(teamType).Players(P.MatchID), FTLibrary.Player).FirstInitial, CalcMinutes(match.Team(teamType).Players(P.MatchID).Quarter(i).Timeline(0).Length, False))
+                _starting(i - 1) &= String.Format("{0}, {1} [{2}]    ", match.Team(teamType).Players(P.MatchID).LastName, match.Team(teamType).Players(P.MatchID).FirstInitial, CalcMinutes(match.Team(teamType).Players(P.MatchID).Quarter(i).Timeline(0).Length, False))
             Next
             For Each P As FTLibrary.MatchPlayerExtended In match.Team(teamType).Quarter(i).EndingBench
                 ' Ending times use the player's current time. Passing False makes zero print as
                 ' 00:00 instead of blank.
-                _ending(i - 1) &= String.Format("{0}, {1} [{2}]     ", DirectCast(match.Team(teamType).Players(P.MatchID), FTLibrary.Player).LastName, DirectCast(match.Team(teamType).Players(P.MatchID), FTLibrary.Player).FirstInitial, CalcMinutes(P.CurrentTime, False))
+                _ending(i - 1) &= String.Format("{0}, {1} [{2}]     ", match.Team(teamType).Players(P.MatchID).LastName, match.Team(teamType).Players(P.MatchID).FirstInitial, CalcMinutes(P.CurrentTime, False))
             Next
         Next
     End Sub

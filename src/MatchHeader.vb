@@ -15,7 +15,7 @@ Public Class MatchHeader
     Public Sub New(match As FTLibrary.Match)
         _league = match.League
         ' The home team is always named first.
-        _title = String.Format("{0} vs. {1}", DirectCast(match.HomeTeam, FTLibrary.Team).Name, DirectCast(match.AwayTeam, FTLibrary.Team).Name)
+        _title = String.Format("{0} vs. {1}", match.HomeTeam.Name, match.AwayTeam.Name)
         ' Practice takes precedence over NAB Challenge, and either one replaces the round.
         If match.PracticeMatch Then
             _round = "Practice Match"

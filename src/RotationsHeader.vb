@@ -14,21 +14,21 @@ Public Class RotationsHeader
     ''' </summary>
     Public Sub New(match As FTLibrary.Match, teamType As String)
         For i = 1 To 4
-            _time(i - 1) = DirectCast(match.Quarter(i), FTLibrary.Quarter).Time
+            _time(i - 1) = match.Quarter(i).Time
             _winner(i - 1) = match.QuarterResult(i)
             ' Margins are signed from the report side's view. If home leads 50 to 38 and the
             ' report is for Away, this gives "Home (-12)". A result matching neither team name
             ' gets no margin.
-            If match.QuarterResult(i) = DirectCast(match.HomeTeam, FTLibrary.Team).Name Then
+            If match.QuarterResult(i) = match.HomeTeam.Name Then
                 _winner(i - 1) &= " (" & If(teamType = "Home", "+", "-") & (match.HomeTeam.Quarter(i).Score - match.AwayTeam.Quarter(i).Score) & ")"
-            ElseIf match.QuarterResult(i) = DirectCast(match.AwayTeam, FTLibrary.Team).Name Then
+            ElseIf match.QuarterResult(i) = match.AwayTeam.Name Then
                 _winner(i - 1) &= " (" & If(teamType = "Home", "-", "+") & (match.AwayTeam.Quarter(i).Score - match.HomeTeam.Quarter(i).Score) & ")"
             End If
         Next
         _matchWinner = match.MatchResult
-        If match.MatchResult = DirectCast(match.HomeTeam, FTLibrary.Team).Name Then
+        If match.MatchResult = match.HomeTeam.Name Then
             _matchWinner &= " (" & If(teamType = "Home", "+", "-") & (match.HomeTeam.MatchScore - match.AwayTeam.MatchScore) & ")"
-        ElseIf match.MatchResult = DirectCast(match.AwayTeam, FTLibrary.Team).Name Then
+        ElseIf match.MatchResult = match.AwayTeam.Name Then
             _matchWinner &= " (" & If(teamType = "Home", "-", "+") & (match.AwayTeam.MatchScore - match.HomeTeam.MatchScore) & ")"
         End If
 

@@ -12,8 +12,8 @@ Public Class RotationsQ2Report
         If Not offTimeline Is Nothing Then
             _offTime = CalcMinutes(offTimeline.QuarterTime, True)
             ' The display name is found by looking up the timeline player's MatchID in the team's
-            ' player list and casting to Player.
-            _offName = DirectCast(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            ' player list.
+            _offName = match.Team(teamType).Players(offTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             ' A substitution back to the bench marks the off side. The on side is marked when it is
             ' substituted back to midfield.
             If offTimeline.Type = PlayerTimelineType.SubstitutedBackToBench Then _offName = _offName.Insert(0, "[SUB] ")
@@ -26,7 +26,7 @@ Public Class RotationsQ2Report
 
         If Not onTimeline Is Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
-            _onName = DirectCast(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            _onName = match.Team(teamType).Players(onTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             If onTimeline.Type = PlayerTimelineType.SubstitutedBackToMidfield Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)

@@ -29,9 +29,8 @@ Public Class RotationsQ3Report
         If offTimeline IsNot Nothing Then
             _offTime = CalcMinutes(offTimeline.QuarterTime, True)
             ' The name comes from the match team's player list, keyed by the timeline player's
-            ' MatchID. teamType must therefore pick the team that holds this player, and the entry
-            ' found must be a Player or CType throws.
-            _offName = CType(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            ' MatchID. teamType must therefore pick the team that holds this player.
+            _offName = match.Team(teamType).Players(offTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             If offTimeline.Type = PlayerTimelineType.SubstitutedBackToBench Then _offName = _offName.Insert(0, "[SUB] ")
             ' This is the player's quarter time as a share of the timeline's quarter time.
             _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
@@ -43,7 +42,7 @@ Public Class RotationsQ3Report
         ' The on side follows the same rules as the off side, using the incoming timeline.
         If onTimeline IsNot Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
-            _onName = CType(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            _onName = match.Team(teamType).Players(onTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             If onTimeline.Type = PlayerTimelineType.SubstitutedBackToMidfield Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)

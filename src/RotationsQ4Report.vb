@@ -21,7 +21,7 @@ Public Class RotationsQ4Report
 
         If offTimeline IsNot Nothing Then
             _offTime = CalcMinutes(offTimeline.QuarterTime, True)
-            _offName = CType(match.Team(teamType).Players(offTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            _offName = match.Team(teamType).Players(offTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             If offTimeline.Type = PlayerTimelineType.SubstitutedBackToBench Then _offName = _offName.Insert(0, "[SUB] ")
             _offQuarterPercent = CalcPercent(offTimeline.Player.QuarterTime, offTimeline.QuarterTime, True)
             _offMatchPercent = CalcPercent(offTimeline.Player.MatchTime, offTimeline.MatchTime, True)
@@ -30,7 +30,7 @@ Public Class RotationsQ4Report
 
         If onTimeline IsNot Nothing Then
             _onTime = CalcMinutes(onTimeline.QuarterTime, True)
-            _onName = CType(match.Team(teamType).Players(onTimeline.Player.MatchID), Player).FullName(PlayerNameType.In_Code_Name, True)
+            _onName = match.Team(teamType).Players(onTimeline.Player.MatchID).FullName(PlayerNameType.In_Code_Name, True)
             If onTimeline.Type = PlayerTimelineType.SubstitutedBackToMidfield Then _onName = _onName.Insert(0, "[SUB] ")
             _onQuarterPercent = CalcPercent(onTimeline.Player.QuarterTime, onTimeline.QuarterTime, True)
             _onMatchPercent = CalcPercent(onTimeline.Player.MatchTime, onTimeline.MatchTime, True)
