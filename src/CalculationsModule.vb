@@ -4,13 +4,11 @@ Module CalculationsModule
             Return String.Empty
         End If
 
-        Dim result As String
         Dim minutes As TimeSpan = New TimeSpan(0, 0, seconds)
 
         ' Hours are folded into minutes, so 3725 seconds shows "62:05" rather than wrapping at an
         ' hour.
-        result = String.Format("{0:00}:{1:00}", (minutes.Hours * 60) + minutes.Minutes, minutes.Seconds)
-        Return result
+        Return String.Format("{0:00}:{1:00}", (minutes.Hours * 60) + minutes.Minutes, minutes.Seconds)
     End Function
 
     Public Function CalcPercent(time As Integer, totalTime As Integer, Optional showSymbol As Boolean = True) As String

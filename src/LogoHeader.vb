@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports System.IO
 
 Public Class LogoHeader
@@ -34,8 +33,7 @@ Public Class LogoHeader
         End If
 
         If Not File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg")) Then
-            Dim img As Image = My.Resources.LanmeRelHeader
-            img.Save(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg"))
+            My.Resources.LanmeRelHeader.Save(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanmeRel", "Logos", Me._teamName & ".jpeg"))
         End If
     End Sub
 End Class

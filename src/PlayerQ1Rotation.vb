@@ -21,12 +21,10 @@ Public Class PlayerQ1Rotation
         _time = CalcMinutes(rotation.QuarterTime, False)
         _type = rotation.ToString
         _length = CalcMinutes(rotation.Length, False)
-        ' Formatting with "{0}" passes the CalcMinutes text through unchanged. All four
-        ' running-time columns use this form.
-        _fieldTime = String.Format("{0}", CalcMinutes(rotation.FieldTime, False))
-        _benchTime = String.Format("{0}", CalcMinutes(rotation.BenchTime, False))
-        _matchFieldTime = String.Format("{0}", CalcMinutes(rotation.MatchFieldTime, False))
-        _matchBenchTime = String.Format("{0}", CalcMinutes(rotation.MatchBenchTime, False))
+        _fieldTime = CalcMinutes(rotation.FieldTime, False)
+        _benchTime = CalcMinutes(rotation.BenchTime, False)
+        _matchFieldTime = CalcMinutes(rotation.MatchFieldTime, False)
+        _matchBenchTime = CalcMinutes(rotation.MatchBenchTime, False)
 
     End Sub
 

@@ -21,12 +21,11 @@ Public Class PlayerQ2Rotation
         _time = CalcMinutes(rotation.QuarterTime, False)
         _type = rotation.ToString
         _length = CalcMinutes(rotation.Length, False)
-        ' Quarter running times come first and match running times follow. All four are formatted
-        ' the same way, with "{0}" passing the CalcMinutes text through unchanged.
-        _fieldTime = String.Format("{0}", CalcMinutes(rotation.FieldTime, False))
-        _benchTime = String.Format("{0}", CalcMinutes(rotation.BenchTime, False))
-        _matchFieldTime = String.Format("{0}", CalcMinutes(rotation.MatchFieldTime, False))
-        _matchBenchTime = String.Format("{0}", CalcMinutes(rotation.MatchBenchTime, False))
+        ' Quarter running times come first and match running times follow.
+        _fieldTime = CalcMinutes(rotation.FieldTime, False)
+        _benchTime = CalcMinutes(rotation.BenchTime, False)
+        _matchFieldTime = CalcMinutes(rotation.MatchFieldTime, False)
+        _matchBenchTime = CalcMinutes(rotation.MatchBenchTime, False)
 
     End Sub
 

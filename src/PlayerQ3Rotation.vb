@@ -21,12 +21,11 @@ Public Class PlayerQ3Rotation
         _type = rotation.ToString
         _length = CalcMinutes(rotation.Length, False)
         ' The field and bench columns are the running totals at this rotation. The match columns
-        ' carry the totals across the whole match. Each is formatted with "{0}", which leaves the
-        ' CalcMinutes text unchanged.
-        _fieldTime = String.Format("{0}", CalcMinutes(rotation.FieldTime, False))
-        _benchTime = String.Format("{0}", CalcMinutes(rotation.BenchTime, False))
-        _matchFieldTime = String.Format("{0}", CalcMinutes(rotation.MatchFieldTime, False))
-        _matchBenchTime = String.Format("{0}", CalcMinutes(rotation.MatchBenchTime, False))
+        ' carry the totals across the whole match.
+        _fieldTime = CalcMinutes(rotation.FieldTime, False)
+        _benchTime = CalcMinutes(rotation.BenchTime, False)
+        _matchFieldTime = CalcMinutes(rotation.MatchFieldTime, False)
+        _matchBenchTime = CalcMinutes(rotation.MatchBenchTime, False)
 
     End Sub
 

@@ -21,12 +21,11 @@ Public Class PlayerQ4Rotation
         ' Type is the rotation's own ToString text, shown as it is.
         _type = rotation.ToString
         _length = CalcMinutes(rotation.Length, False)
-        ' The running quarter and match times are formatted the same way. The "{0}" format passes
-        ' the CalcMinutes text through unchanged.
-        _fieldTime = String.Format("{0}", CalcMinutes(rotation.FieldTime, False))
-        _benchTime = String.Format("{0}", CalcMinutes(rotation.BenchTime, False))
-        _matchFieldTime = String.Format("{0}", CalcMinutes(rotation.MatchFieldTime, False))
-        _matchBenchTime = String.Format("{0}", CalcMinutes(rotation.MatchBenchTime, False))
+        ' The running quarter and match times are formatted the same way.
+        _fieldTime = CalcMinutes(rotation.FieldTime, False)
+        _benchTime = CalcMinutes(rotation.BenchTime, False)
+        _matchFieldTime = CalcMinutes(rotation.MatchFieldTime, False)
+        _matchBenchTime = CalcMinutes(rotation.MatchBenchTime, False)
 
     End Sub
 
