@@ -4,11 +4,11 @@ Module CalculationsModule
             Return String.Empty
         End If
 
-        Dim minutes As TimeSpan = New TimeSpan(0, 0, seconds)
+        Dim duration As TimeSpan = New TimeSpan(0, 0, seconds)
 
         ' Hours are folded into minutes, so 3725 seconds shows "62:05" rather than wrapping at an
         ' hour.
-        Return String.Format("{0:00}:{1:00}", (minutes.Hours * 60) + minutes.Minutes, minutes.Seconds)
+        Return String.Format("{0:00}:{1:00}", (duration.Hours * 60) + duration.Minutes, duration.Seconds)
     End Function
 
     Public Function CalcPercent(time As Integer, totalTime As Integer, Optional showSymbol As Boolean = True) As String

@@ -91,8 +91,8 @@ Public Class MatchReport
 
             ' Marks the quarter when this player's MatchID is in the team's starting bench. Exit
             ' For stops at the first match, so repeated entries change nothing.
-            For Each matchBy In match.Team(teamType).Quarter(i).StartingBench
-                If matchBy.MatchID = player.MatchID Then
+            For Each startingPlayer In match.Team(teamType).Quarter(i).StartingBench
+                If startingPlayer.MatchID = player.MatchID Then
                     _playerStartBench(i - 1) = True
                     Exit For
                 End If

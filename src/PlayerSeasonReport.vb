@@ -14,7 +14,7 @@ Public Class PlayerSeasonReport
     Dim _totalMatchQ3Time As Integer
     Dim _totalMatchQ4Time As Integer
     Dim _highestMatchTime As String
-    Dim _lowestMatchTIme As String
+    Dim _lowestMatchTime As String
 
 #Region "Properties"
     Public Property TotalGames() As Integer
@@ -119,10 +119,10 @@ Public Class PlayerSeasonReport
 
     Public Property LowestMatchTime() As String
         Get
-            Return _lowestMatchTIme
+            Return _lowestMatchTime
         End Get
         Set(ByVal value As String)
-            _lowestMatchTIme = value
+            _lowestMatchTime = value
         End Set
     End Property
 

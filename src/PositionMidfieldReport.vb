@@ -84,8 +84,8 @@ Public Class PositionMidfieldReport
 
             ' Players are matched by MatchID. Exit For stops at the first hit, so a duplicate
             ' entry cannot change the result.
-            For Each matchPlayer As MatchPlayerExtended In match.Team(teamType).Quarter(i).StartingBench
-                If matchPlayer.MatchID = player.MatchID Then
+            For Each startingPlayer As MatchPlayerExtended In match.Team(teamType).Quarter(i).StartingBench
+                If startingPlayer.MatchID = player.MatchID Then
                     _playerStartBench(i - 1) = True
                     Exit For
                 End If

@@ -39,30 +39,30 @@ Public Class ProjectionsReport
     'CLASS FUNCTIONS
     Private Function CalculateProjection(ByVal minutes As Integer, ByVal player As MatchPlayer, ByVal match As Match, ByVal quarterLength As Integer) As String
         'VARIABLES
-        Dim secondsLeft As Integer
-        Dim secondsLeftTotal As Integer
+        Dim projectedTime As Integer
+        Dim expectedMatchTime As Integer
 
-        'DETERMINE SECONDS LEFT
+        'DETERMINE EXPECTED MATCH TIME
         Select Case match.CurrentQuarter
             Case 1
                 ' The expected match length is the actual time of completed quarters plus
                 ' quarterLength minutes for the current and later quarters. Example: quarterLength
                 ' 10, current quarter 3, Q1 610 and Q2 590 gives 1200 + 610 + 590 = 2400 seconds.
-                secondsLeftTotal = quarterLength * 60 * 4
+                expectedMatchTime = quarterLength * 60 * 4
             Case 2
-                secondsLeftTotal = (quarterLength * 60 * 3) + match.Quarter(1).Time
+                expectedMatchTime = (quarterLength * 60 * 3) + match.Quarter(1).Time
             Case 3
-                secondsLeftTotal = (quarterLength * 60 * 2) + match.Quarter(1).Time + match.Quarter(2).Time
-            ' A CurrentQuarter outside 1 to 4 leaves secondsLeftTotal at 0.
+                expectedMatchTime = (quarterLength * 60 * 2) + match.Quarter(1).Time + match.Quarter(2).Time
+            ' A CurrentQuarter outside 1 to 4 leaves expectedMatchTime at 0.
             Case 4
-                secondsLeftTotal = (quarterLength * 60) + match.Quarter(1).Time + match.Quarter(2).Time + match.Quarter(3).Time
+                expectedMatchTime = (quarterLength * 60) + match.Quarter(1).Time + match.Quarter(2).Time + match.Quarter(3).Time
         End Select
         ' Subtracts the time the player has already missed and the extra minutes off. Example:
         ' 2400 - (1500 - 900) - 300 = 1500, which is 62.5%. Extra minutes beyond the time left
         ' leave the player with the time already played.
-        secondsLeft = Math.Max(secondsLeftTotal - (match.MatchTime - player.MatchTime) - (minutes * 60), player.MatchTime)
+        projectedTime = Math.Max(expectedMatchTime - (match.MatchTime - player.MatchTime) - (minutes * 60), player.MatchTime)
 
-        Return String.Format("{0} [{1}]", CalcMinutes(secondsLeft, False), CalcPercent(secondsLeft, secondsLeftTotal, True))
+        Return String.Format("{0} [{1}]", CalcMinutes(projectedTime, False), CalcPercent(projectedTime, expectedMatchTime, True))
     End Function
 
     'PROPERTIES
