@@ -10,7 +10,7 @@ Imports Xunit
 ''' </summary>
 Public Class HeaderAndSeasonTests
 
-#Region "Jobs"
+#Region "Reports"
 
     <Fact>
     Public Sub MatchHeaderNamesTheSidesAndReplacesTheRound()

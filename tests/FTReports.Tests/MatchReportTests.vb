@@ -36,7 +36,7 @@ Public Class MatchReportTests
 
 #End Region
 
-#Region "Jobs"
+#Region "Reports"
 
     <Fact>
     Public Sub MatchReportShowsQuarterTimeFieldTimeAndPercent()

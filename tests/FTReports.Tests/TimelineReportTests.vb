@@ -37,7 +37,7 @@ Public Class TimelineReportTests
 
 #End Region
 
-#Region "Jobs"
+#Region "Reports"
 
     <Fact>
     Public Sub BarsGiveEachSegmentItsLengthAndColour()
